@@ -152,7 +152,7 @@ Module basORCAAPI
                 reqStream.Write(post_data, 0, post_data.Length)
                 reqStream.Close()
 
-                intSt = Log_Write("Push確認POST送信:" & strPushurl, "送信内容:" & strSaveSQL.Replace(vbCrLf, ""))
+                intSt = Write_LogData("Push確認POST送信:" & strPushurl, "送信内容:" & strSaveSQL.Replace(vbCrLf, ""))
 
                 'レスポンスを取得する
                 res = CType(req.GetResponse(), System.Net.HttpWebResponse)
@@ -174,7 +174,7 @@ Module basORCAAPI
                     Console.WriteLine(ex.Message)
                 End If
                 ' 失敗
-                intSt = Log_Write("Push確認POST送信エラー:", ex.Message)
+                intSt = Write_LogData("Push確認POST送信エラー:", ex.Message)
             End Try
 
             'API戻り値 => データ取得
@@ -194,7 +194,7 @@ Module basORCAAPI
                 Check_PushData = 0
 
             Catch ex As Exception
-                intSt = Log_Write("エラー発生(Check_PushData)：" & ex.Message, "")
+                intSt = Write_LogData("エラー発生(Check_PushData)：" & ex.Message, "")
                 Check_PushData = -1
             End Try
 
@@ -203,7 +203,7 @@ Module basORCAAPI
             Cursor.Current = System.Windows.Forms.Cursors.Default
 
         Catch ex As Exception
-            intSt = Log_Write("エラー発生(Check_PushData)：" & ex.Message, "")
+            intSt = Write_LogData("エラー発生(Check_PushData)：" & ex.Message, "")
         End Try
 
         Return Check_PushData
@@ -947,12 +947,12 @@ Module basORCAAPI
 
             If intPushDataCount > 0 Then
                 ' Only non-empty results are logged.
-                wAccess = Log_Write("Push Data取得完了", "件数=" & intPushDataCount.ToString())
+                wAccess = Write_LogData("Push Data取得完了", "件数=" & intPushDataCount.ToString())
 
             End If
         Catch ex As Exception
             Set_PushData = -1
-            wAccess = Log_Write("エラー発生:Set_PushData", ex.Message)
+            wAccess = Write_LogData("エラー発生:Set_PushData", ex.Message)
         End Try
 
     End Function
@@ -1094,7 +1094,7 @@ Module basORCAAPI
             Next
 
         Catch ex As Exception
-            wAccess = Log_Write("エラー発生:GetJChildren", ex.Message)
+            wAccess = Write_LogData("エラー発生:GetJChildren", ex.Message)
             ' An exception at any depth sets intWCount to 0. The outer levels keep walking, so
             ' later "data" properties refill from slot 1 and the count copied below reflects only
             ' those.

@@ -230,7 +230,7 @@ Module basORCA_ADL_API
             ' Any parse, range or read error ends the whole file with -1. A file with no records
             ' still returns 0.
             intCount = -1
-            intRet = Log_Write("エラー発生(Get_ADL_File_Data)：", ex.Message)
+            intRet = Write_LogData("エラー発生(Get_ADL_File_Data)：", ex.Message)
         End Try
 
         Return intCount
@@ -284,7 +284,7 @@ Module basORCA_ADL_API
             ' Strips the watched folder prefix to leave the file name.
             strWWork = strWWName.Replace(strForderName + "\", "")
             strNewName = Get_AppPath2() + "\work\" + strWWork
-            intRet = Log_Write("ファイル発見", strWWName)
+            intRet = Write_LogData("ファイル発見", strWWName)
             ' An earlier copy in the work folder is deleted first so the move does not collide
             ' with it.
             If File_Found(strNewName) Then
@@ -294,12 +294,12 @@ Module basORCA_ADL_API
             ' A return of 1 is treated as a failed move. An empty result tells the caller to skip
             ' the file.
             If intRet = 1 Then
-                intRet = Log_Write("エラー", "ファイル移動不可")
+                intRet = Write_LogData("エラー", "ファイル移動不可")
                 Return ""
             End If
             strResult = strNewName
         Catch ex As Exception
-            intRet = Log_Write("エラー Move_PatientFile:", ex.Message)
+            intRet = Write_LogData("エラー Move_PatientFile:", ex.Message)
             strResult = ""
         End Try
 

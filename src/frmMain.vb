@@ -54,7 +54,7 @@ Public Class frmMain
         End If
 
         'メニューを整理
-        mnuHelpManual.Enabled = System.IO.File.Exists(Get_AppPath() & "\manual.pdf")
+        mnuHelpManual.Enabled = System.IO.File.Exists(Get_AppPath2() & "\manual.pdf")
 
         ' On first run the connection dialog is shown before the interval is read and any
         ' automatic start.

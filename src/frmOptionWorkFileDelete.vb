@@ -25,7 +25,7 @@ Public Class frmOptionWorkFileDelete
         System.Windows.Forms.Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
 
         Try
-            iRet = Log_Write("作業ファイル削除開始", "基準日=" & txtSDay.Text)
+            iRet = Write_LogData("作業ファイル削除開始", "基準日=" & txtSDay.Text)
 
             'フォルダからファイルの一覧を取得する
             aryFiles = System.IO.Directory.GetFiles(strWorkFolder, "*.txt", System.IO.SearchOption.TopDirectoryOnly)
@@ -42,7 +42,7 @@ Public Class frmOptionWorkFileDelete
                     End If
                 Next
 
-                iRet = Log_Write("ADL連携ファイル削除", "削除ファイル数=" & iFileCount.ToString)
+                iRet = Write_LogData("ADL連携ファイル削除", "削除ファイル数=" & iFileCount.ToString)
 
                 MessageBox.Show(iFileCount.ToString & "件のファイルを削除しました。", ("正常終了"),
                             MessageBoxButtons.OK, _
@@ -52,7 +52,7 @@ Public Class frmOptionWorkFileDelete
             End If
 
         Catch ex As Exception
-            iRet = Log_Write("エラー発生：ADL連携ファイル削除開始", ex.Message)
+            iRet = Write_LogData("エラー発生：ADL連携ファイル削除開始", ex.Message)
             MessageBox.Show(ex.Message, ("エラー発生"),
                             MessageBoxButtons.OK, _
                             MessageBoxIcon.Warning)
