@@ -12,9 +12,14 @@ Namespace ElteNix.WS.Windows.Forms
             Return AppDomain.CurrentDomain.BaseDirectory.TrimEnd("/"c, "\"c)
         End Function
 
-        ''' <summary>The exe's name without its extension.</summary>
+        ''' <summary>
+        ''' The exe's name without its extension; the calling assembly's name where no exe started the
+        ''' process (a test host).
+        ''' </summary>
+        <Runtime.CompilerServices.MethodImpl(Runtime.CompilerServices.MethodImplOptions.NoInlining)>
         Public Function Get_AppExeName2() As String
-            Return Path.GetFileNameWithoutExtension(Reflection.Assembly.GetEntryAssembly().Location)
+            Dim asm As Reflection.Assembly = If(Reflection.Assembly.GetEntryAssembly(), Reflection.Assembly.GetCallingAssembly())
+            Return Path.GetFileNameWithoutExtension(asm.Location)
         End Function
 
         ''' <summary>The arguments after the exe, joined by spaces.</summary>

@@ -57,7 +57,7 @@ Namespace ElteNix.WS.Windows.Forms
         ''' </summary>
         Private Shared Function Get_Trial_DaysLeft() As Integer
             Dim strFolder As String = Path.Combine(Environment.GetFolderPath(Environment.SpecialFolder.LocalApplicationData), "ElteNix")
-            Dim strFile As String = Path.Combine(strFolder, strProductID1 & strProductID2 & "_" & Get_AppExeName2() & ".trial")
+            Dim strFile As String = Path.Combine(strFolder, strProductID1 & strProductID2 & ".trial")
             Dim dtFirst As Date
 
             If Not File.Exists(strFile) Then
