@@ -281,9 +281,10 @@ Module basORCA_ADL_API
         Dim strNewName As String
 
         Try
-            ' Strips the watched folder prefix to leave the file name.
-            strWWork = strWWName.Replace(strForderName + "\", "")
+            ' Strips the watched folder prefix to leave the file name, whatever the separator.
+            strWWork = System.IO.Path.GetFileName(strWWName)
             strNewName = Get_AppPath2() + "\work\" + strWWork
+            System.IO.Directory.CreateDirectory(Get_AppPath2() + "\work")
             intRet = Write_LogData("ファイル発見", strWWName)
             ' An earlier copy in the work folder is deleted first so the move does not collide
             ' with it.

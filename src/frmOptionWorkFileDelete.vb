@@ -11,7 +11,7 @@ Public Class frmOptionWorkFileDelete
         Dim iRet As Integer = 0
         Dim iFileCount As Integer = 0
 
-        Dim strWorkFolder As String = Get_AppPath2() & "\Work"
+        Dim strWorkFolder As String = Get_AppPath2() & "\work"
         Dim aryFiles As String()
         Dim strCreateDate As String
 

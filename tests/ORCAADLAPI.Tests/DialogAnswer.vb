@@ -42,6 +42,11 @@ Friend Module DialogAnswer
         End Get
     End Property
 
+    ''' <summary>Disposes the default instance of frmMain, so the next use starts a new one.</summary>
+    Friend Sub Fresh_Main_Form()
+        Global.ORCA_ADL_API.My.MyProject.Forms.frmMain = Nothing
+    End Sub
+
     Friend Function Ini_Path() As String
         Return IO.Path.Combine(Get_AppPath2(), "ORCAADLAPI.ini")
     End Function

@@ -3,6 +3,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub Start_TrialContinuesAndLoadsSettings_FileEndCloses()
+        Fresh_Main_Form()
         Write_Ini("API_HOST=127.0.0.1", "Interval=5")
         Answer("ライセンス確認", "試用する")
         Main_Form.Show()
@@ -17,6 +18,7 @@ Public Class StartTests
 
     <Fact>
     Public Sub Start_EmptyApiHostShowsFirstStartMessageAndOrcaSettings()
+        Fresh_Main_Form()
         Write_Ini("API_HOST=")
         Answered.Clear()
         Answer("ライセンス確認", "試用する")
