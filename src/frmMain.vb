@@ -95,7 +95,13 @@ Public Class frmMain
     End Sub
 
     Private Sub mnuHelpManual_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpManual.Click
-        System.Diagnostics.Process.Start(Get_AppPath2() & "\manual.pdf")
+        Dim strManual As String = System.IO.Path.Combine(Get_AppPath2(), "manual.pdf")
+        ' Mono's shell execute does not hand a document to xdg-open on Linux, so it is called there.
+        If Environment.OSVersion.Platform = PlatformID.Unix Then
+            System.Diagnostics.Process.Start("xdg-open", """" & strManual & """")
+        Else
+            System.Diagnostics.Process.Start(strManual)
+        End If
     End Sub
 
     Private Sub mnuHelpVerUp_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpVerUp.Click

@@ -10,6 +10,7 @@ Public Class StartTests
         Assert.EndsWith(" - 試用中", Main_Form.Text)
         Assert.Equal(5000, Main_Form.Timer1.Interval)
         Assert.Contains("$Patient_ID$", strSendADLBase)
+        Assert.True(Main_Form.mnuHelpManual.Enabled)
 
         Dim form As frmMain = Main_Form
         form.mnuFileEnd.PerformClick()
