@@ -126,27 +126,25 @@ Public Module OrcaStandIn
             strID = doc.Descendants("Patient_ID").First().Value
             strMonth = doc.Descendants("Perform_Date").First().Value.Substring(0, 7)
         Catch ex As Exception
-            Return Result("97", "送信内容に誤りがあります", strID)
+            Return Result("97", "送信内容に誤りがあります")
         End Try
         If Not Read_List(Path.Combine(strDataFolder, "patients.txt")).Contains(strID) Then
-            Return Result("10", "患者番号に該当する患者が存在しません", strID)
+            Return Result("10", "患者番号に該当する患者が存在しません")
         End If
         If Read_List(Path.Combine(strDataFolder, "locked.txt")).Contains(strID) Then
-            Return Result("99", "他端末使用中", strID)
+            Return Result("99", "他端末使用中")
         End If
         File.WriteAllText(Path.Combine(strDataFolder, strID & "_" & strMonth & ".xml"), strRequest)
         Console.WriteLine("registered: " & strID & " " & strMonth)
-        Return Result("00", "処理終了", strID)
+        Return Result("00", "処理終了")
     End Function
 
-    Private Function Result(ByVal strCode As String, ByVal strMessage As String, ByVal strID As String) As String
+    Private Function Result(ByVal strCode As String, ByVal strMessage As String) As String
         Return "<?xml version=""1.0"" encoding=""UTF-8""?>" & vbLf &
                "<xmlio2>" & vbLf &
                "  <hsptevalmodres type=""record"">" & vbLf &
-               "    <Information_Date type=""string"">" & Date.Today.ToString("yyyy-MM-dd") & "</Information_Date>" & vbLf &
                "    <Api_Result type=""string"">" & strCode & "</Api_Result>" & vbLf &
                "    <Api_Result_Message type=""string"">" & strMessage & "</Api_Result_Message>" & vbLf &
-               "    <Patient_ID type=""string"">" & Net.WebUtility.HtmlEncode(strID) & "</Patient_ID>" & vbLf &
                "  </hsptevalmodres>" & vbLf &
                "</xmlio2>" & vbLf
     End Function
