@@ -34,6 +34,7 @@ Module basAutoUpdate
             End If
 
         Catch ex As Exception
+            MessageBox.Show(ex.Message, ("エラー発生"), MessageBoxButtons.OK, MessageBoxIcon.Warning)
             iRet = 1
         End Try
 
@@ -55,18 +56,20 @@ Module basAutoUpdate
 
         Try
             webclient = New WebClient
-            'Shift_JIS でデータを取得する
-            webclient.Encoding = System.Text.Encoding.GetEncoding(932)
-            strGetData = webclient.DownloadString(strUpdateURL)
-            webclient.Dispose()
+            Using webclient
+                'Shift_JIS でデータを取得する
+                webclient.Encoding = System.Text.Encoding.GetEncoding(932)
+                strGetData = webclient.DownloadString(strUpdateURL)
+            End Using
 
             intSt = strGetData.IndexOf("Ver-", 0)
-            If intSt <> 0 Then
+            If intSt >= 0 Then
                 intEd = strGetData.IndexOf(" は", intSt)
                 strHTMLData = strGetData.Substring(intSt, intEd - intSt)
             End If
             'アプリケーションのバージョンと比較する
-            If strHTMLData <> myVersionData Then
+            ' A page without the version marker offers no update.
+            If strHTMLData.Length > 0 AndAlso strHTMLData <> myVersionData Then
                 rFlag = True
                 'バージョン格納
                 strUpdate_Version = strHTMLData
@@ -75,6 +78,8 @@ Module basAutoUpdate
             End If
         Catch ex As Exception
             rFlag = False
+            ' An unreachable or unreadable page is reported by Auto_Update, not taken as the latest.
+            Throw
         End Try
 
         Return rFlag

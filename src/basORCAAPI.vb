@@ -95,7 +95,8 @@ Module basORCAAPI
 
     ''' <summary>
     ''' Polls the push event API for events since the saved date and time and leaves the raw reply
-    ''' in strPushAPIResult for Set_PushData. Returns -1 only when reading the reply fails.
+    ''' in strPushAPIResult for Set_PushData. Returns -1 when the request cannot be made (a missing
+    ''' certificate or a wrong password) or the reply cannot be read.
     ''' </summary>
     Public Function Check_PushData() As Integer
         Dim intSt As Integer
@@ -106,6 +107,7 @@ Module basORCAAPI
         Dim strW_Date As String = ""
 
         Check_PushData = 0
+        strPushAPIResult = ""
 
         Cursor.Current = System.Windows.Forms.Cursors.WaitCursor
         Try
@@ -135,11 +137,11 @@ Module basORCAAPI
             req.ContentLength = post_data.Length
 
             xCert = New X509Certificate2()
-            ' The certificate is read from strP12FileName on every call. MachineKeySet with
-            ' PersistKeySet keeps the imported private key in the machine key store after the
-            ' call. A missing file or wrong password throws into the outer catch, which leaves the
-            ' return at 0 and skips the cursor reset.
-            xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet Or X509KeyStorageFlags.PersistKeySet)
+            ' The certificate is read from strP12FileName on every call. Its private key is not
+            ' persisted, so it leaves the machine key store with the certificate object. A missing
+            ' file or wrong password throws into the outer catch, which returns -1 and skips the
+            ' cursor reset.
+            xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet)
             req.ClientCertificates.Add(xCert)
 
             ' Basic credentials are sent together with the client certificate.
@@ -190,6 +192,8 @@ Module basORCAAPI
                     ' mark says otherwise.
                     Dim sr As StreamReader = New StreamReader(resStream)
                     strPushAPIResult = sr.ReadToEnd()
+                    sr.Close()
+                    res.Close()
                 End If
                 Check_PushData = 0
 
@@ -204,6 +208,7 @@ Module basORCAAPI
 
         Catch ex As Exception
             intSt = Write_LogData("エラー発生(Check_PushData)：" & ex.Message, "")
+            Check_PushData = -1
         End Try
 
         Return Check_PushData
@@ -522,6 +527,8 @@ Module basORCAAPI
             sr = New System.IO.StreamReader(data, System.Text.Encoding.UTF8)
             System.Threading.Thread.Sleep(10)
             ORCA_API_Get_PatientInfo = sr.ReadToEnd()
+            sr.Close()
+            res.Close()
             intSt = Write_LogData("API送信結果（患者取得）:" & strWCode, ORCA_API_Get_PatientInfo)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -555,7 +562,7 @@ Module basORCAAPI
             req = CType(WebRequest.Create(url), System.Net.HttpWebRequest)
             req.Method = "GET"
             xCert = New X509Certificate2()
-            xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet Or X509KeyStorageFlags.PersistKeySet)
+            xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet)
             req.ClientCertificates.Add(xCert)
             req.Credentials = New System.Net.NetworkCredential(strORCA_USER, strORCA_PASSWD)
             res = CType(req.GetResponse(), System.Net.HttpWebResponse)
@@ -564,6 +571,8 @@ Module basORCAAPI
             sr = New System.IO.StreamReader(data, System.Text.Encoding.UTF8)
             System.Threading.Thread.Sleep(10)
             ORCA_API_Get_PatientInfo_Cloud = sr.ReadToEnd()
+            sr.Close()
+            res.Close()
             intSt = Write_LogData("API送信結果（患者取得）:" & strWCode, ORCA_API_Get_PatientInfo_Cloud)
         Catch ex As Exception
             MessageBox.Show(ex.Message, "エラー発生", MessageBoxButtons.OK, MessageBoxIcon.Exclamation)
@@ -676,6 +685,7 @@ Module basORCAAPI
             End If
 
         Catch ex As Exception
+            If res Is Nothing = False Then res.Close()
             ORCA_API_Send_ADL = "登録エラー：エラー発生(" & ex.Message & ")"
         End Try
 
@@ -710,7 +720,7 @@ Module basORCAAPI
         req = CType(WebRequest.Create(url), System.Net.HttpWebRequest)
         req.Method = "POST"
         xCert = New X509Certificate2()
-        xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet Or X509KeyStorageFlags.PersistKeySet)
+        xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet)
         req.ClientCertificates.Add(xCert)
         req.ContentType = strORCA_CONTENT_TYPE
         req.ContentLength = post_data.Length
@@ -784,6 +794,7 @@ Module basORCAAPI
             End If
 
         Catch ex As Exception
+            If res Is Nothing = False Then res.Close()
             ORCA_API_Send_ADL_Cloud = "登録エラー：エラー発生(" & ex.Message & ")"
         End Try
 
@@ -881,6 +892,7 @@ Module basORCAAPI
             End If
 
         Catch ex As Exception
+            If res Is Nothing = False Then res.Close()
             ORCA_API_Send_Shinryo = "登録エラー：エラー発生(" & ex.Message & ")"
         End Try
 
@@ -985,9 +997,10 @@ Module basORCAAPI
                             ' overflows the (100) arrays and is caught below.
                             intWCount += 1
                         ElseIf jName = "body" Then 'uuid，id，event，time，Patient_Mode，Patient_ID，Request_Number，Accept_Date，Accept_Time，Accept_Id，Department_Code，Physician_Code
-                            ' "body" restarts the Medical_Information slot counter, so the entries
-                            ' of each record are numbered from 1.
+                            ' "body" restarts the Medical_Information slot and entry counters, so the
+                            ' entries of each record are numbered and counted from 1.
                             intWCount2 = 0
+                            intWCount3 = 0
                         End If
                     Else
                         ' Each element's children are walked with blnArry set, which sends
@@ -1095,10 +1108,10 @@ Module basORCAAPI
 
         Catch ex As Exception
             wAccess = Write_LogData("エラー発生:GetJChildren", ex.Message)
-            ' An exception at any depth sets intWCount to 0. The outer levels keep walking, so
-            ' later "data" properties refill from slot 1 and the count copied below reflects only
-            ' those.
+            ' An exception at any depth sets intWCount to 0 and is thrown on, so the walk stops
+            ' and Set_PushData returns -1.
             intWCount = 0
+            Throw
         End Try
         ' Every recursion level copies intWCount here on exit, and the outermost call copies last.
         ' Levels that leave through Exit Sub skip this copy.

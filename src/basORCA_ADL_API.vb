@@ -153,7 +153,9 @@ Module basORCA_ADL_API
                 strAll = Reader.ReadToEnd()
                 Reader.Close()
                 strline = strAll.Split(New String() {vbCrLf}, StringSplitOptions.None)
-                intN = strline.Count - 2
+                ' The piece after the last line break is a record too when it is not empty.
+                intN = strline.Count - 1
+                If strline(intN).Length = 0 Then intN -= 1
                 ' Each line overwrites the patient, date and mode globals, so only the last line's
                 ' values reach Set_ADL_Data.
                 For intLoop = 0 To intN
@@ -225,10 +227,10 @@ Module basORCA_ADL_API
                     End If
                 Next
             End Using
-            intCount = 0
+            ' A file with no record gives -1 too, so the previous file's globals are not sent.
+            intCount = If(intN < 0, -1, 0)
         Catch ex As Exception
-            ' Any parse, range or read error ends the whole file with -1. A file with no records
-            ' still returns 0.
+            ' Any parse, range or read error ends the whole file with -1.
             intCount = -1
             intRet = Write_LogData("エラー発生(Get_ADL_File_Data)：", ex.Message)
         End Try

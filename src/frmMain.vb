@@ -76,7 +76,8 @@ Public Class frmMain
 
         strStartMode = "0"
         If strCommand.Length >= 5 AndAlso strCommand.Substring(0, 5) = "START" Then
-            cmdStart.PerformClick()
+            ' The handler is called directly: the button is not clickable before the form is shown.
+            cmdStart_Click(cmdStart, EventArgs.Empty)
             strStartMode = "1"
         End If
 
@@ -89,8 +90,8 @@ Public Class frmMain
     Private Sub mnuHelpAbout_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles mnuHelpAbout.Click
         Dim dlg1 As New frmAbout2
 
-        dlg1.ShowDialog(Me) ' (Me)で親FormのNewを行う。
         dlg1.ShowInTaskbar = False
+        dlg1.ShowDialog(Me) ' (Me)で親FormのNewを行う。
         dlg1.Dispose()
     End Sub
 
@@ -253,22 +254,25 @@ Public Class frmMain
         Dim spl() As String
         Dim strAllData As String = ""
         Dim strPath As String = ""
+        Dim intIndex As Integer = 0
 
         If lisErrorData.Items.Count > 0 Then
             intMax = lisErrorData.Items.Count - 1
             If MessageBox.Show("エラーデータをリトライ出きるようにしますか？", "リトライ処理確認", MessageBoxButtons.YesNo, MessageBoxIcon.Question) = System.Windows.Forms.DialogResult.Yes Then
                 With lisErrorData
                     For intCount = 0 To intMax
-                        ' Always reads the first item, because each moved entry is removed and the
-                        ' next one shifts to index 0.
-                        strAllData = .Items.Item(0)  'エラーデータ格納
+                        ' Reads at intIndex: a moved entry is removed and the next one shifts up,
+                        ' while an entry that is not three fields stays and is stepped past.
+                        strAllData = .Items.Item(intIndex)  'エラーデータ格納
                         spl = strAllData.Split(";")
 
                         If spl.Length = 3 Then
                             strPath = spl(2).Replace(Get_AppPath2() & "\work", strForderName)
                             lngResult = File_Move(spl(2), strPath)
                             lngResult = Write_LogData("リトライ処理開始  " & spl(0), "ファイル=" & spl(2))
-                            .Items.RemoveAt(0)
+                            .Items.RemoveAt(intIndex)
+                        Else
+                            intIndex += 1
                         End If
                     Next
                 End With

@@ -27,6 +27,19 @@ Public Class frmOption
 
         Dim retc As Integer
 
+        ' The retry count is checked first, so a refused save leaves the shared settings as they
+        ' were.
+        If Is_Numeric(txtRetry.Text) = True Then
+            intRetry = Integer.Parse(txtRetry.Text)
+        Else
+            System.Windows.Forms.MessageBox.Show( _
+                  "数値を指定して下さい。", _
+                  "指定エラー", _
+                  System.Windows.Forms.MessageBoxButtons.OK, _
+                  System.Windows.Forms.MessageBoxIcon.Exclamation)
+            Exit Sub
+        End If
+
         strForderName = txtForder.Text
         strOutForderName = txtOutForder.Text
         strInterval = txtInterval.Text
@@ -40,19 +53,6 @@ Public Class frmOption
         strRetryAuto = "0"
         If chkHatia.Checked = True Then
             strRetryAuto = "1"
-        End If
-
-        ' The fields above are already copied into the shared settings, so leaving here keeps them
-        ' changed in memory but not written by Put_Sys.
-        If Is_Numeric(txtRetry.Text) = True Then
-            intRetry = Integer.Parse(txtRetry.Text)
-        Else
-            System.Windows.Forms.MessageBox.Show( _
-                  "数値を指定して下さい。", _
-                  "指定エラー", _
-                  System.Windows.Forms.MessageBoxButtons.OK, _
-                  System.Windows.Forms.MessageBoxIcon.Exclamation)
-            Exit Sub
         End If
 
         retc = Put_Sys()
