@@ -1,6 +1,6 @@
 Imports System.Net
 
-''' <summary>Job 9: the version-up check reads the update page and compares its version with the program's.</summary>
+''' <summary>The version-up check reads the update page and compares its version with the program's.</summary>
 Public Class HelpTests
 
     ''' <summary>Serves the page once on loopback, in Shift_JIS as the check reads it, and points strUpdateURL at it.</summary>

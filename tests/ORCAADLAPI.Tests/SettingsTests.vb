@@ -1,4 +1,4 @@
-''' <summary>Jobs 2, 3 and 4: the settings dialogs save through Put_Sys* what Get_Sys* reads back.</summary>
+''' <summary>The settings dialogs save through Put_Sys* what Get_Sys* reads back.</summary>
 Public Class SettingsTests
 
     <Fact>

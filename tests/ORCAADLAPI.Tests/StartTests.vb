@@ -1,4 +1,4 @@
-''' <summary>Job 1 (start behind the trial dialog) and job 10 (File → 終了).</summary>
+''' <summary>Start behind the trial dialog, and File → 終了.</summary>
 Public Class StartTests
 
     <Fact>
