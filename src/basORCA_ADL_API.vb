@@ -136,8 +136,8 @@ Module basORCA_ADL_API
         Dim strline() As String
         Dim strWADLMode As String
         Dim strWork As String = ""
-        Dim strIDtch As String = ""
-        Dim strSyujyutsusyabi As String = ""
+        Dim strWDischarge_Date As String = ""
+        Dim strWPerform_Date As String = ""
 
         strWADLMode = "1"
         Try
@@ -170,13 +170,13 @@ Module basORCA_ADL_API
                     strWork = strline(intLoop).Substring(74, 6).Trim
                     ' The perform month is read as YYYYMM and set to its first day. If that is
                     ' before the admission date, the admission date is used instead.
-                    strSyujyutsusyabi = strWork.Substring(0, 4) & "-" & strWork.Substring(4, 2) & "-01"
-                    If Date.Parse(strSyujyutsusyabi) < Date.Parse(strADLAdmission_Date) Then
-                        strSyujyutsusyabi = strADLAdmission_Date
+                    strWPerform_Date = strWork.Substring(0, 4) & "-" & strWork.Substring(4, 2) & "-01"
+                    If Date.Parse(strWPerform_Date) < Date.Parse(strADLAdmission_Date) Then
+                        strWPerform_Date = strADLAdmission_Date
                     End If
-                    strADLPerform_Date = strSyujyutsusyabi
+                    strADLPerform_Date = strWPerform_Date
                     strWork = strline(intLoop).Substring(4030, 8)
-                    strIDtch = strWork.Substring(0, 4) & "-" & strWork.Substring(4, 2) & "-" & strWork.Substring(6, 2)
+                    strWDischarge_Date = strWork.Substring(0, 4) & "-" & strWork.Substring(4, 2) & "-" & strWork.Substring(6, 2)
                     ' 0 means admission was before the perform month. Since every day is >= 0, the
                     ' whole month counts as admitted.
                     intNyuinDay = 0
@@ -187,8 +187,8 @@ Module basORCA_ADL_API
                     ' 31 means no discharge inside the perform month. Set_ADL_Data later narrows
                     ' it to the real month length.
                     intTaiinDay = 31
-                    If strADLPerform_Date.Substring(0, 7) = strIDtch.Substring(0, 7) Then
-                        intTaiinDay = Integer.Parse(strIDtch.Substring(8, 2))
+                    If strADLPerform_Date.Substring(0, 7) = strWDischarge_Date.Substring(0, 7) Then
+                        intTaiinDay = Integer.Parse(strWDischarge_Date.Substring(8, 2))
                     End If
                     strWADLMode = strline(intLoop).Substring(80, 1).Trim
                     strADLMode = strWADLMode
@@ -337,24 +337,24 @@ Module basORCA_ADL_API
         Dim intWLoop As Integer = 0
         Dim strResult As String = ""
         Dim strHidukeDDate As String
-        Dim intSyametuHi As Integer
+        Dim intGetumatuDay As Integer
         Dim intSyonitiDay As Integer
-        Dim strWHiru As String
-        Dim strChusyaData(110) As String
+        Dim strWDayData As String
+        Dim strEvaluationData(110) As String
         Dim strWork As String
 
-        intSyametuHi = 31
+        intGetumatuDay = 31
         intSyonitiDay = 1
         'APIに送るADL一覧をパラメターから抽出
         Try
             ' The month length is taken from the yyyy-MM-dd month-end date of the perform month.
             ' For example, a last day of 30 gives 30.
             strHidukeDDate = Get_GetumatuDay(strADLPerform_Date)
-            intSyametuHi = Integer.Parse(strHidukeDDate.Substring(8, 2))
+            intGetumatuDay = Integer.Parse(strHidukeDDate.Substring(8, 2))
             If intTaiinDay = 31 Then
                 ' Mutates the global, so a later call sees the month length instead of the 31
                 ' sentinel.
-                intTaiinDay = intSyametuHi
+                intTaiinDay = intGetumatuDay
             End If
             ' The first day present in the month. It is 1 when admission was in an earlier month.
             If intNyuinDay = 0 Then
@@ -365,36 +365,36 @@ Module basORCA_ADL_API
             'ADL　を初期写しADLファイル中にないのは初期この段階で設定
             If intWMode = 3 Then
                 For intLoop = 1 To 110
-                    strChusyaData(intLoop) = ""
+                    strEvaluationData(intLoop) = ""
                     If intLoop <= 9 Then
-                        strChusyaData(intLoop) = Create_Initial_Data(intSyametuHi)
+                        strEvaluationData(intLoop) = Create_Initial_Data(intGetumatuDay)
                     Else
                         Select Case intLoop
                             ' Single-flag items carry one value, not 31.
                             Case 10, 11
-                                strChusyaData(intLoop) = "0"
+                                strEvaluationData(intLoop) = "0"
                             Case 12 To 18
-                                strChusyaData(intLoop) = Create_Initial_Data(intSyametuHi)
+                                strEvaluationData(intLoop) = Create_Initial_Data(intGetumatuDay)
                             Case 19 To 28
-                                strChusyaData(intLoop) = "0"
+                                strEvaluationData(intLoop) = "0"
                             Case 29 To 39
-                                strChusyaData(intLoop) = Create_Initial_Data(intSyametuHi)
+                                strEvaluationData(intLoop) = Create_Initial_Data(intGetumatuDay)
                             Case 81 To 86
-                                strChusyaData(intLoop) = Create_Initial_Data(intSyametuHi)
+                                strEvaluationData(intLoop) = Create_Initial_Data(intGetumatuDay)
                             Case 91
-                                strChusyaData(intLoop) = Create_Initial_Data(intSyametuHi)
+                                strEvaluationData(intLoop) = Create_Initial_Data(intGetumatuDay)
                             Case 101 To 104
-                                strChusyaData(intLoop) = Create_Initial_Data(intSyametuHi)
+                                strEvaluationData(intLoop) = Create_Initial_Data(intGetumatuDay)
                             Case 110
-                                strChusyaData(intLoop) = Create_Initial_Data_R(intSyametuHi)
+                                strEvaluationData(intLoop) = Create_Initial_Data_R(intGetumatuDay)
                             Case Else
-                                strChusyaData(intLoop) = ""
+                                strEvaluationData(intLoop) = ""
                         End Select
                     End If
                 Next
             Else
                 For intLoop = 1 To 110
-                    strChusyaData(intLoop) = ""
+                    strEvaluationData(intLoop) = ""
                 Next
             End If
 
@@ -404,18 +404,18 @@ Module basORCA_ADL_API
                     ' the file value when it does, and empty outside the stay.
                     If intLoop <= 9 Then
                         For intWLoop = 1 To 31
-                            If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intSyametuHi Then
-                                strWHiru = "0"
+                            If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intGetumatuDay Then
+                                strWDayData = "0"
                                 If strADLFileData(intLoop, intWLoop).Trim.Length > 0 Then
-                                    strWHiru = strADLFileData(intLoop, intWLoop)
+                                    strWDayData = strADLFileData(intLoop, intWLoop)
                                 End If
                             Else
-                                strWHiru = ""
+                                strWDayData = ""
                             End If
                             If Not (intWLoop = 31) Then
-                                strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru & ","
+                                strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData & ","
                             Else
-                                strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru
+                                strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData
                             End If
                         Next
                     Else
@@ -424,116 +424,116 @@ Module basORCA_ADL_API
                                 ' Single-flag items take the mark from the first day present only.
                                 ' Marks on later days are ignored.
                                 If strADLFileData(intLoop, intSyonitiDay) = "1" Then
-                                    strChusyaData(intLoop) = "1"
+                                    strEvaluationData(intLoop) = "1"
                                 Else
-                                    strChusyaData(intLoop) = "0"
+                                    strEvaluationData(intLoop) = "0"
                                 End If
                             Case 12 To 18
                                 For intWLoop = 1 To 31
-                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intSyametuHi Then
-                                        strWHiru = "0"
+                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intGetumatuDay Then
+                                        strWDayData = "0"
                                         If strADLFileData(intLoop, intWLoop).Trim.Length > 0 Then
-                                            strWHiru = strADLFileData(intLoop, intWLoop)
+                                            strWDayData = strADLFileData(intLoop, intWLoop)
                                         End If
                                     Else
-                                        strWHiru = ""
+                                        strWDayData = ""
                                     End If
                                     If Not (intWLoop = 31) Then
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru & ","
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData & ","
                                     Else
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData
                                     End If
                                 Next
                             Case 19 To 28           '特養いずれれ必要な項目
                                 If strADLFileData(intLoop, intSyonitiDay) = "1" Then
-                                    strChusyaData(intLoop) = "1"
+                                    strEvaluationData(intLoop) = "1"
                                 Else
-                                    strChusyaData(intLoop) = "0"
+                                    strEvaluationData(intLoop) = "0"
                                 End If
                             Case 29 To 39           '特養いずれ必要な項目
                                 For intWLoop = 1 To 31
-                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intSyametuHi Then
-                                        strWHiru = "0"
+                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intGetumatuDay Then
+                                        strWDayData = "0"
                                         If strADLFileData(intLoop, intWLoop).Trim.Length > 0 Then
-                                            strWHiru = strADLFileData(intLoop, intWLoop)
+                                            strWDayData = strADLFileData(intLoop, intWLoop)
                                         End If
                                     Else
-                                        strWHiru = ""
+                                        strWDayData = ""
                                     End If
                                     If Not (intWLoop = 31) Then
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru & ","
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData & ","
                                     Else
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData
                                     End If
                                 Next
                             Case 81 To 86
                                 For intWLoop = 1 To 31
-                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intSyametuHi Then
-                                        strWHiru = "0"
+                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intGetumatuDay Then
+                                        strWDayData = "0"
                                         If strADLFileData(intLoop, intWLoop).Trim.Length > 0 Then
-                                            strWHiru = strADLFileData(intLoop, intWLoop)
+                                            strWDayData = strADLFileData(intLoop, intWLoop)
                                         End If
                                     Else
-                                        strWHiru = ""
+                                        strWDayData = ""
                                     End If
                                     If Not (intWLoop = 31) Then
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru & ","
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData & ","
                                     Else
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData
                                     End If
                                 Next
                             Case 91 '処方
                                 For intWLoop = 1 To 31
-                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intSyametuHi Then
-                                        strWHiru = "0"
+                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intGetumatuDay Then
+                                        strWDayData = "0"
                                         If strADLFileData(intLoop, intWLoop).Trim.Length > 0 Then
-                                            strWHiru = strADLFileData(intLoop, intWLoop)
+                                            strWDayData = strADLFileData(intLoop, intWLoop)
                                         End If
                                     Else
-                                        strWHiru = ""
+                                        strWDayData = ""
                                     End If
                                     If Not (intWLoop = 31) Then
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru & ","
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData & ","
                                     Else
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData
                                     End If
                                 Next
                             Case 101 To 104 '褥瘡
                                 For intWLoop = 1 To 31
-                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intSyametuHi Then
-                                        strWHiru = "0"
+                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intGetumatuDay Then
+                                        strWDayData = "0"
                                         If strADLFileData(intLoop, intWLoop).Trim.Length > 0 Then
-                                            strWHiru = strADLFileData(intLoop, intWLoop)
+                                            strWDayData = strADLFileData(intLoop, intWLoop)
                                         End If
                                     Else
-                                        strWHiru = ""
+                                        strWDayData = ""
                                     End If
                                     If Not (intWLoop = 31) Then
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru & ","
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData & ","
                                     Else
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData
                                     End If
                                 Next
                             Case 110 '褥瘡
                                 For intWLoop = 1 To 31
                                     ' Row 110 defaults to "-" instead of "0" inside the stay.
-                                    strWHiru = "-"
-                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intSyametuHi Then
-                                        strWHiru = "-"
+                                    strWDayData = "-"
+                                    If intWLoop >= intNyuinDay AndAlso intWLoop <= intTaiinDay AndAlso intWLoop <= intGetumatuDay Then
+                                        strWDayData = "-"
                                         If strADLFileData(intLoop, intWLoop).Trim.Length > 0 Then
-                                            strWHiru = strADLFileData(intLoop, intWLoop)
+                                            strWDayData = strADLFileData(intLoop, intWLoop)
                                         End If
                                     Else
-                                        strWHiru = ""
+                                        strWDayData = ""
                                     End If
                                     If Not (intWLoop = 31) Then
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru & ","
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData & ","
                                     Else
-                                        strChusyaData(intLoop) = strChusyaData(intLoop) & strWHiru
+                                        strEvaluationData(intLoop) = strEvaluationData(intLoop) & strWDayData
                                     End If
                                 Next
                             Case Else
-                                strChusyaData(intLoop) = ""
+                                strEvaluationData(intLoop) = ""
                         End Select
                     End If
                 Next
@@ -544,31 +544,31 @@ Module basORCA_ADL_API
             strWork = strWork.Replace("$Perform_Date$", strADLPerform_Date)
             ' Empty rows are skipped, so their placeholders stay in the template text unchanged.
             For intLoop = 1 To 100
-                If strChusyaData(intLoop).Length > 0 Then
+                If strEvaluationData(intLoop).Length > 0 Then
                     strHidukeDDate = "$aEvaluation_Daily_" & intLoop.ToString("00") & "$"
-                    strWork = strWork.Replace(strHidukeDDate, strChusyaData(intLoop))
+                    strWork = strWork.Replace(strHidukeDDate, strEvaluationData(intLoop))
                 End If
             Next
             ' Rows 10, 11 and 19 to 28 are also substituted under the shorter $aEvaluationNN$
             ' form, so both forms in the template receive the same flag.
             For intLoop = 10 To 11
-                If strChusyaData(intLoop).Length > 0 Then
+                If strEvaluationData(intLoop).Length > 0 Then
                     strHidukeDDate = "$aEvaluation" & intLoop.ToString("00") & "$"
-                    strWork = strWork.Replace(strHidukeDDate, strChusyaData(intLoop))
+                    strWork = strWork.Replace(strHidukeDDate, strEvaluationData(intLoop))
                 End If
             Next
             For intLoop = 19 To 28
-                If strChusyaData(intLoop).Length > 0 Then
+                If strEvaluationData(intLoop).Length > 0 Then
                     strHidukeDDate = "$aEvaluation" & intLoop.ToString("00") & "$"
-                    strWork = strWork.Replace(strHidukeDDate, strChusyaData(intLoop))
+                    strWork = strWork.Replace(strHidukeDDate, strEvaluationData(intLoop))
                 End If
             Next
             ' These five are replaced even when empty, which blanks their placeholders.
-            strWork = strWork.Replace("$aEvaluation_Daily_a$", strChusyaData(101))
-            strWork = strWork.Replace("$aEvaluation_Daily_b$", strChusyaData(102))
-            strWork = strWork.Replace("$aEvaluation_Daily_c$", strChusyaData(103))
-            strWork = strWork.Replace("$aEvaluation_Daily_d$", strChusyaData(104))
-            strWork = strWork.Replace("$aDesignr_Total_Score_Daily$", strChusyaData(110))
+            strWork = strWork.Replace("$aEvaluation_Daily_a$", strEvaluationData(101))
+            strWork = strWork.Replace("$aEvaluation_Daily_b$", strEvaluationData(102))
+            strWork = strWork.Replace("$aEvaluation_Daily_c$", strEvaluationData(103))
+            strWork = strWork.Replace("$aEvaluation_Daily_d$", strEvaluationData(104))
+            strWork = strWork.Replace("$aDesignr_Total_Score_Daily$", strEvaluationData(110))
             strResult = strWork
         Catch ex As Exception
             ' On error an empty string is returned, which makes Start_ADL_Renkei skip sending.
