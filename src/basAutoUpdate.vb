@@ -47,7 +47,6 @@ Module basAutoUpdate
         Dim strHTMLData As String = ""
 
         Dim myVersionData As String = String.Format("Ver-{0}", My.Application.Info.Version.ToString)
-        Dim webclient As WebClient
         Dim strGetData As String
         Dim intSt As Integer = 0
         Dim intEd As Integer = 0
@@ -55,8 +54,7 @@ Module basAutoUpdate
         Dim rFlag As Boolean = False
 
         Try
-            webclient = New WebClient
-            Using webclient
+            Using webclient As New WebClient
                 'Shift_JIS でデータを取得する
                 webclient.Encoding = System.Text.Encoding.GetEncoding(932)
                 strGetData = webclient.DownloadString(strUpdateURL)

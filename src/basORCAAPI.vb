@@ -100,7 +100,6 @@ Module basORCAAPI
     ''' </summary>
     Public Function Check_PushData() As Integer
         Dim intSt As Integer
-        Dim strSaveSQL As String = ""
         Dim strORCA_Body As String = ""
         Dim strORCA_API_Head As String = ""
         Dim strORCA_Data As String = ""
@@ -113,16 +112,15 @@ Module basORCAAPI
         Try
 
             ' Event and user filters are blanked so every event is requested.
-            strSaveSQL = strPushBase.Replace("$event$", "")
-            strSaveSQL = strSaveSQL.Replace("$user$", "")
+            strORCA_Body = strPushBase.Replace("$event$", "")
+            strORCA_Body = strORCA_Body.Replace("$user$", "")
             ' The window runs from the last seen time to 23:00:00 on the same date. For a saved
             ' "yyyy/MM/dd" and "HH:mm:ss" it becomes "yyyy-MM-dd HH:mm:ss" to "yyyy-MM-dd
             ' 23:00:00". Events after 23:00 fall outside it.
             strW_Date = strGetLastDate.Replace("/", "-")
-            strSaveSQL = strSaveSQL.Replace("$start_time$", strW_Date & " " & strGetLastTime)
-            strSaveSQL = strSaveSQL.Replace("$end_time$", strW_Date & " 23:00:00")
+            strORCA_Body = strORCA_Body.Replace("$start_time$", strW_Date & " " & strGetLastTime)
+            strORCA_Body = strORCA_Body.Replace("$end_time$", strW_Date & " 23:00:00")
 
-            strORCA_Body = strSaveSQL
             ' Line endings are reduced to LF before encoding. ContentLength below comes from these
             ' same bytes, so both must be taken from the converted text.
             Dim post_data As Byte() = System.Text.Encoding.UTF8.GetBytes(strORCA_Body.Replace(vbCrLf, vbLf))
@@ -136,7 +134,6 @@ Module basORCAAPI
             req.Accept = "application/json"
             req.ContentLength = post_data.Length
 
-            xCert = New X509Certificate2()
             ' The certificate is read from strP12FileName on every call. Its private key is not
             ' persisted, so it leaves the machine key store with the certificate object. A missing
             ' file or wrong password throws into the outer catch, which returns -1 and skips the
@@ -154,7 +151,7 @@ Module basORCAAPI
                 reqStream.Write(post_data, 0, post_data.Length)
                 reqStream.Close()
 
-                intSt = Write_LogData("Push確認POST送信:" & strPushurl, "送信内容:" & strSaveSQL.Replace(vbCrLf, ""))
+                intSt = Write_LogData("Push確認POST送信:" & strPushurl, "送信内容:" & strORCA_Body.Replace(vbCrLf, ""))
 
                 'レスポンスを取得する
                 res = CType(req.GetResponse(), System.Net.HttpWebResponse)
@@ -561,7 +558,6 @@ Module basORCAAPI
             'Requestオブジェクトを作成
             req = CType(WebRequest.Create(url), System.Net.HttpWebRequest)
             req.Method = "GET"
-            xCert = New X509Certificate2()
             xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet)
             req.ClientCertificates.Add(xCert)
             req.Credentials = New System.Net.NetworkCredential(strORCA_USER, strORCA_PASSWD)
@@ -719,7 +715,6 @@ Module basORCAAPI
         post_data = enc.GetBytes(strWData)
         req = CType(WebRequest.Create(url), System.Net.HttpWebRequest)
         req.Method = "POST"
-        xCert = New X509Certificate2()
         xCert = New X509Certificate2(ReadFileAsBytes(strP12FileName), strP12Password, X509KeyStorageFlags.MachineKeySet)
         req.ClientCertificates.Add(xCert)
         req.ContentType = strORCA_CONTENT_TYPE
@@ -774,8 +769,7 @@ Module basORCAAPI
 
                 ' The raw response is written to result.xml in the current working directory and
                 ' replaced on every call.
-                Dim file_name As String = "result.xml"
-                System.IO.File.WriteAllText(file_name, strResult)
+                System.IO.File.WriteAllText("result.xml", strResult)
 
                 sr.Close()
                 resStream.Close()

@@ -159,12 +159,10 @@ Module basORCA_ADL_API
                 ' Each line overwrites the patient, date and mode globals, so only the last line's
                 ' values reach Set_ADL_Data.
                 For intLoop = 0 To intN
-                    Dim val As Integer = 0
                     ' Fixed-width record layout. Each offset below is a column position in the
                     ' line, and a line shorter than the furthest offset used throws and makes the
                     ' read return -1.
-                    val = Integer.Parse(strline(intLoop).Substring(64, 10).Trim)
-                    strADLPatientCode = val.ToString
+                    strADLPatientCode = Integer.Parse(strline(intLoop).Substring(64, 10).Trim).ToString
                     strWork = strline(intLoop).Substring(4018, 8).Trim
                     strADLAdmission_Date = strWork.Substring(0, 4) & "-" & strWork.Substring(4, 2) & "-" & strWork.Substring(6, 2)
                     strWork = strline(intLoop).Substring(74, 6).Trim
