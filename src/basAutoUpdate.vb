@@ -75,7 +75,6 @@ Module basAutoUpdate
                 rFlag = False
             End If
         Catch ex As Exception
-            rFlag = False
             ' An unreachable or unreadable page is reported by Auto_Update, not taken as the latest.
             Throw
         End Try
